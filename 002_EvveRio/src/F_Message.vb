@@ -119,7 +119,7 @@ Friend Class F_Message
       Try
         IO.File.WriteAllText(tmp1, tstr)
       Catch ex As Exception
-        TORTERIO.TORTERIOTools.TORTERIOMessaging.MessageAdd("Fehler beim schreiben der Registrierungsdatei(" & CodeFileName & ")", "F_Message-->TORTERIO_Register", TORTERIO.TORTERIOTools.TORTERIOMessaging.MsgTypes.IsError_Critical, TORTERIO.TORTERIOTools.TORTERIOMessaging.MsgTypes.IsError_Critical, False, Nothing)
+        TORTERIO.TORTERIOTools.TORTERIOMessaging.MessageAdd("Fehler beim schreiben der Registrierungsdatei(" & CodeFileName & ")", "F_Message-->TORTERIO_Register", ex, TORTERIO.TORTERIOTools.TORTERIOMessaging.MsgTypes.IsError_Critical, False, Nothing)
       End Try
 
       ' A failed write is only logged, so the method returns the empty CodeInfo without uploading.

@@ -1,6 +1,6 @@
 Imports System.Net
 Imports System.IO
-Imports TORTERIO.TORTERIOTools
+Imports EvveRio.TORTERIO.TORTERIOTools
 
 Module TORTERIO_RegisterWeb
 

@@ -1,5 +1,5 @@
 Imports EvveRio.ISHUAC
-Imports TORTERIO.TORTERIOTools.TORTERIOMessaging
+Imports EvveRio.TORTERIO.TORTERIOTools.TORTERIOMessaging
 
 Module mMain
 

@@ -1,0 +1,1 @@
+(defun c:app () (princ "App"))

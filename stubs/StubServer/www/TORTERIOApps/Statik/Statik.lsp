@@ -1,0 +1,1 @@
+(defun c:statik () (princ "Statik"))
