@@ -266,8 +266,9 @@ Module mMain
 
         Dim l_ShellCMD As String = ""
         Dim l_ShellPara As String = ""
-        ' If the value is not an existing file, it is read as an executable followed by
+        ' An existing file is started as it is. Otherwise the value is read as an executable followed by
         ' arguments, split after ".exe": "C:\a\b.exe /x" gives "C:\a\b.exe" and "/x".
+        If IO.File.Exists(l_ShellFile) Then l_ShellCMD = l_ShellFile
         If l_ShellFile <> String.Empty AndAlso IO.File.Exists(l_ShellFile) = False Then
             Dim l_tmpExtIndex As Integer = l_ShellFile.ToLower.IndexOf(".exe")
             If l_tmpExtIndex <= 0 Then l_tmpExtIndex = l_ShellFile.ToLower.IndexOf(".exe")

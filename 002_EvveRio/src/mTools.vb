@@ -169,7 +169,10 @@ Module mTools
                             thrAll = False
                             EvveRio.TORTERIO.TORTERIOTools.TORTERIOMessaging.MessageAdd("Update wurde vom Benutzer abgebrochen(Beenden von ActiveXApps)", "mMain-->Main", Nothing, TORTERIO.TORTERIOTools.TORTERIOMessaging.MsgTypes.IsError_NonCritical, False, Nothing)
                         End If
-                        objActiveX = GetObject(, P)
+                        Try
+                            objActiveX = GetObject(, P)
+                        Catch ex As Exception
+                        End Try
                     End While
                     objActiveX = Nothing
                     If thrAll = False Then Exit For
