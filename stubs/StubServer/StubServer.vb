@@ -51,6 +51,7 @@ Public Module StubServer
             Dim l_Stream As NetworkStream = client.GetStream()
             Try
                 Dim l_Request As String() = ReadLine(l_Stream).Split(" "c)
+                If l_Request.Length < 2 Then Return
                 Dim l_Headers As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
                 Do
                     Dim l_Line As String = ReadLine(l_Stream)
