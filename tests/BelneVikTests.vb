@@ -47,44 +47,43 @@ Public Class BelneVikTests
             End Sub)
     End Sub
 
-    ''' <summary>Ticks update and install of one app, presses install/update, answers the questions.</summary>
+    ''' <summary>With an AutoCAD 24.1 running, ticks update and install of one app, presses install/update, answers the questions.</summary>
     Private Shared Function Install(ByVal customer As String, ByVal app As String, ByVal programPath As String) As List(Of String)
         Dim l_Messages As New List(Of String)
-        RunUI(
-            Sub()
-                BelneVik.My.MySettings.Default.as_txtCustomername = customer
-                BelneVik.My.MySettings.Default.as_txtProgPath = programPath
-                Dim l_Form As New fMain
-                l_Form.Show()
-                For Each l_Row As DataGridViewRow In l_Form.dgApps.Rows
-                    l_Row.Cells("colUpdate").Value = (CStr(l_Row.Cells("AppName").Value) = app)
-                    l_Row.Cells("InstallAcad").Value = (CStr(l_Row.Cells("AppName").Value) = app)
-                Next
-                l_Form.cmdInstallUpdate.PerformClick()
-            End Sub,
-            Function(form)
-                If TypeOf form Is EvveRio.F_Main AndAlso form.Modal Then
-                    CType(form, EvveRio.F_Main).cmd_doDownload.PerformClick()
-                    Return True
-                End If
-                If MessageText(form) Is Nothing Then Return False
-                form.DialogResult = DialogResult.OK
-                Return True
-            End Function, l_Messages)
+        Using l_Acad As Process = StartCad("acad", "24.1s (x64)")
+            Try
+                RunUI(
+                    Sub()
+                        BelneVik.My.MySettings.Default.as_txtCustomername = customer
+                        BelneVik.My.MySettings.Default.as_txtProgPath = programPath
+                        Dim l_Form As New fMain
+                        l_Form.Show()
+                        For Each l_Row As DataGridViewRow In l_Form.dgApps.Rows
+                            l_Row.Cells("colUpdate").Value = (CStr(l_Row.Cells("AppName").Value) = app)
+                            l_Row.Cells("InstallAcad").Value = (CStr(l_Row.Cells("AppName").Value) = app)
+                        Next
+                        l_Form.cmdInstallUpdate.PerformClick()
+                    End Sub,
+                    Function(form)
+                        If TypeOf form Is EvveRio.F_Main AndAlso form.Modal Then
+                            CType(form, EvveRio.F_Main).cmd_doDownload.PerformClick()
+                            Return True
+                        End If
+                        If MessageText(form) Is Nothing Then Return False
+                        form.DialogResult = DialogResult.OK
+                        Return True
+                    End Function, l_Messages)
+            Finally
+                l_Acad.Kill()
+            End Try
+        End Using
         Return l_Messages
     End Function
 
     <Fact>
     Public Sub InstallUpdatesTheAppLoadsItIntoTheRunningCadAndWritesTheRegistrationFile()
         Dim l_Programs As String = NewFolder("programs")
-        Using l_Acad As Process = StartCad("acad", "24.1s (x64)")
-            Try
-                Dim l_Messages = Install("Muster GmbH", "App", l_Programs)
-                Assert.Equal({"Bitte schliessen Sie Ihr CAD Programm um die Updates durchzuführen."}, l_Messages)
-            Finally
-                l_Acad.Kill()
-            End Try
-        End Using
+        Assert.Equal({"Bitte schliessen Sie Ihr CAD Programm um die Updates durchzuführen."}, Install("Muster GmbH", "App", l_Programs))
         Assert.True(File.Exists(Path.Combine(l_Programs, "App", "App_24_01_x64.cui")))
         Dim l_State As String = CadState("acad")
         Assert.Contains("SupportPath=;" & l_Programs & vbLf, l_State.Replace(vbCrLf, vbLf))
@@ -97,14 +96,7 @@ Public Class BelneVikTests
     <Fact>
     Public Sub InstallWithoutMenuFileForTheCadVersionSaysSo()
         Dim l_Programs As String = NewFolder("programs")
-        Using l_Acad As Process = StartCad("acad", "24.1s (x64)")
-            Try
-                Dim l_Messages = Install("Beispiel AG", "Statik", l_Programs)
-                Assert.Contains(l_Messages, Function(m) m.StartsWith("Keine passende Menudatei für ihre AutoCAD Version gefunden(Statik_24_01_x64.cui)"))
-            Finally
-                l_Acad.Kill()
-            End Try
-        End Using
+        Assert.Contains(Install("Beispiel AG", "Statik", l_Programs), Function(m) m.StartsWith("Keine passende Menudatei für ihre AutoCAD Version gefunden(Statik_24_01_x64.cui)"))
         Assert.True(File.Exists(Path.Combine(l_Programs, "Statik", "Statik.lsp")))
         Assert.DoesNotContain("Menu=", CadState("acad"))
     End Sub

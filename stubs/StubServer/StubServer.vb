@@ -171,7 +171,7 @@ Public Module StubServer
 
     Private Sub Respond(ByVal stream As Stream, ByVal status As Integer, ByVal type As String, ByVal body As Byte())
         Dim l_Reason As String = If(status = 200, "OK", If(status = 201, "Created", If(status = 404, "Not Found", "Bad Gateway")))
-        Dim l_Head As Byte() = Latin1.GetBytes("HTTP/1.1 " & status & " " & l_Reason & vbCrLf & "Content-Type: " & type & vbCrLf & "Content-Length: " & body.Length & vbCrLf & "Connection: close" & vbCrLf & vbCrLf)
+        Dim l_Head As Byte() = Latin1.GetBytes("HTTP/1.1 " & status & " " & l_Reason & vbCrLf & "Content-Type: " & type & vbCrLf & "Content-Length: " & body.Length & vbCrLf & "Connection: close" & vbCrLf & "Proxy-Connection: close" & vbCrLf & vbCrLf)
         stream.Write(l_Head, 0, l_Head.Length)
         stream.Write(body, 0, body.Length)
         Console.WriteLine("  " & status)
