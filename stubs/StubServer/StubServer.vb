@@ -89,9 +89,10 @@ Public Module StubServer
 
     Private Sub ServeFile(ByVal stream As Stream, ByVal urlPath As String)
         Dim l_Local As String = Path.Combine(m_Root, urlPath.TrimStart("/"c).Replace("/", Path.DirectorySeparatorChar))
-        If Path.GetFullPath(l_Local).StartsWith(m_Root) AndAlso File.Exists(l_Local) Then
+        Dim l_Inside As Boolean = Path.GetFullPath(l_Local).StartsWith(m_Root)
+        If l_Inside AndAlso File.Exists(l_Local) Then
             Respond(stream, 200, "application/octet-stream", File.ReadAllBytes(l_Local))
-        ElseIf Path.GetFullPath(l_Local).StartsWith(m_Root) AndAlso Directory.Exists(l_Local) Then
+        ElseIf l_Inside AndAlso Directory.Exists(l_Local) Then
             ' IIS-Stil: eine Zeile je Eintrag, Datum deutsch, Ordner mit &lt;dir&gt;
             Dim l_Folder As String = "/" & urlPath.Trim("/"c) & "/"
             If l_Folder = "//" Then l_Folder = "/"
