@@ -96,9 +96,11 @@ Public Class BelneVikTests
     <Fact>
     Public Sub InstallWithoutMenuFileForTheCadVersionSaysSo()
         Dim l_Programs As String = NewFolder("programs")
-        Assert.Contains(Install("Beispiel AG", "Statik", l_Programs), Function(m) m.StartsWith("Keine passende Menudatei für ihre AutoCAD Version gefunden(Statik_24_01_x64.cui)"))
+        ' the program path typed with a closing backslash
+        Assert.Contains(Install("Beispiel AG", "Statik", l_Programs & "\"), Function(m) m.StartsWith("Keine passende Menudatei für ihre AutoCAD Version gefunden(Statik_24_01_x64.cui)"))
         Assert.True(File.Exists(Path.Combine(l_Programs, "Statik", "Statik.lsp")))
         Assert.DoesNotContain("Menu=", CadState("acad"))
+        Assert.Contains("TRUSTEDPATHS=;" & l_Programs & "\..." & vbLf, CadState("acad").Replace(vbCrLf, vbLf))
     End Sub
 
     <Fact>

@@ -132,7 +132,7 @@ Public Class fMain
             Dim TrustedPaths As String = AcadApp.Documents(0).GetVariable("TRUSTEDPATHS")
             Dim s As String
 
-            s = TORTERIOPath.Trim & "\...".Replace("\\", "\")
+            s = TORTERIOPath.Trim.TrimEnd("\"c) & "\...".Replace("\\", "\")
             If (";" & TrustedPaths & ";").ToUpper.Contains((";" & s & ";").ToUpper) Then
 
             Else
