@@ -57,15 +57,33 @@ Public Class EvveRioTests
     Public Sub RunIsLoggedAndWithSilentItsErrorsGoToAnErrorFileWithExitCode99()
         Dim l_AllLog As String = Path.Combine(ExeDir, "IxmeRenAll.log")
         Dim l_AllBefore As Long = If(File.Exists(l_AllLog), New FileInfo(l_AllLog).Length, 0)
-        Assert.Equal(99, RunEvveRio("-s" & NewFolder("local"), "-t" & Url("gibtsnicht/"), "-r/gibtsnicht/prog.exe", "-#silent"))
+        Assert.Equal(99, RunEvveRio("-s" & NewFolder("local"), "-t" & Url("gibtsnicht/"), "-r/gibtsnicht/prog.exe", "-#eGeheim1", "-#silent"))
 
         Dim l_Log As String = File.ReadAllText(Path.Combine(ExeDir, "IxmeRen.log"))
         Assert.Contains("#### -s", l_Log)
+        ' the code-signing password shows neither in the log nor in the restart file
+        Assert.Contains("-#e**** ", l_Log)
+        Assert.DoesNotContain("Geheim1", File.ReadAllText(Path.Combine(ExeDir, "last_Update.bat")))
         Assert.Contains("<Text>Fehler beim Update von", l_Log)
         Assert.Equal(l_AllBefore + New FileInfo(Path.Combine(ExeDir, "IxmeRen.log")).Length, New FileInfo(l_AllLog).Length)
         Dim l_Report As String = Directory.GetFiles(ExeDir, "*_ERROR.xml").OrderBy(Function(f) File.GetLastWriteTime(f)).Last
         Assert.Contains("Zu startende Datei konnte nicht gefunden werden", File.ReadAllText(l_Report))
         Assert.Contains("Fehler beim Update von", File.ReadAllText(l_Report))
+    End Sub
+
+    <Fact>
+    Public Sub CriticalErrorWithoutSilentIsShownAndEndsWithExitCode1()
+        ' the test host's own arguments hold no switch of EvveRio: a run without -s and -t, which fails
+        Dim l_ExitCode As Integer = -1
+        Dim l_Messages As New List(Of String)
+        RunUI(Sub() l_ExitCode = mMain.Main(), Function(form) AnswerMessage(form, "Fehler beim Update", DialogResult.OK), l_Messages)
+        Assert.Contains(l_Messages, Function(m) m.StartsWith("Fehler beim Update von  aus /"))
+        Assert.Equal(1, l_ExitCode)
+    End Sub
+
+    <Fact>
+    Public Sub QuotedCommandLineKeepsEveryArgument()
+        Assert.Equal({"-s/tmp/a b", "-f", "x"}, SplitCommandLineArgs("'-s/tmp/a b' -f x").Where(Function(a) a IsNot Nothing).ToArray)
     End Sub
 
     <Fact>
@@ -116,9 +134,14 @@ Public Class EvveRioTests
                     Next
                 End Sub)
             l_User.Start()
-            RunUI(Sub() l_Result = WaitForProcesses2End("evwait"))
+            Dim l_Open As Integer = -1
+            RunUI(Sub()
+                      l_Result = WaitForProcesses2End("evwait")
+                      l_Open = Application.OpenForms.OfType(Of F_Wait).Count
+                  End Sub)
             If l_Proc.HasExited = False Then l_Proc.Kill()
             Assert.False(l_Result)
+            Assert.Equal(0, l_Open)
             Assert.StartsWith("Bitte beenden Sie evwait.", l_Desc)
         End Using
         Using l_Proc As Process = Process.Start(l_Exe, "1")
@@ -129,10 +152,19 @@ Public Class EvveRioTests
     End Sub
 
     <Fact>
-    Public Sub RunningActiveXAppIsAskedToCloseAndTheUpdateGoesOnOnceItIs()
+    Public Sub RunningActiveXAppIsAskedToCloseAndTheUpdateGoesOnOnceItIsButNotAfterCancel()
         Dim l_From As Integer = MessagesLastID(MsgTypes.Alle)
         Dim l_Messages As New List(Of String)
         Dim l_Result As Boolean
+        Using l_Acad As Process = StartCad("acad", "24.1s (x64)")
+            Try
+                RunUI(Sub() l_Result = WaitForActiveX2End("Autocad.Application"), Function(form) AnswerMessage(form, "Bitte beenden Sie", DialogResult.Cancel))
+            Finally
+                l_Acad.Kill()
+            End Try
+        End Using
+        Assert.False(l_Result)
+        l_From = MessagesLastID(MsgTypes.Alle)
         Using l_Acad As Process = StartCad("acad", "24.1s (x64)")
             RunUI(Sub() l_Result = WaitForActiveX2End("Autocad.Application"),
                   Function(form)

@@ -93,6 +93,7 @@ Public Class UpdateTests
         Assert.Equal(Path.Combine("lokal", "Übersicht Preise.csv"), l_Files.Single(Function(f) f.GetFilenameFromServerPath.StartsWith("Ü")).Localpath)
         ' without SearchSubForlders the subfolder is left out
         Assert.Equal(3, l_Files.Count)
+        Assert.Equal("update.vendor.example", ServerNameFromAddress("http://update.vendor.example"))
     End Sub
 
     <Fact>

@@ -36,6 +36,7 @@ Partial Friend Class F_Main
 		frm.prgBar_All.Visible = False
 
 		frm.ShowDialog()
+		frm.Dispose()
 		' Only the Download button sets DoDownload to True, so closing the dialog any other way
 		' returns False.
 		Return frm.DoDownload

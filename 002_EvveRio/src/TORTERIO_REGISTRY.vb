@@ -14,8 +14,10 @@ Module TORTERIO_REGISTRY
 	Private Declare Function RegCloseKey Lib "advapi32.dll" (ByVal hKey As Integer) As Integer
 	Private Declare Function RegCreateKey Lib "advapi32.dll"  Alias "RegCreateKeyA"(ByVal hKey As Integer, ByVal lpSubKey As String, ByRef phkResult As Integer) As Integer
 	Private Declare Function RegDeleteValue Lib "advapi32.dll"  Alias "RegDeleteValueA"(ByVal hKey As Integer, ByVal lpValueName As String) As Integer
-	Private Declare Function RegQueryValueEx Lib "advapi32.dll"  Alias "RegQueryValueExA"(ByVal hKey As Integer, ByVal lpValueName As String, ByVal lpReserved As Integer, ByRef lpType As Integer, ByRef lpData As Object, ByRef lpcbData As Integer) As Integer
-	Private Declare Function RegSetValueEx Lib "advapi32.dll"  Alias "RegSetValueExA"(ByVal hKey As Integer, ByVal lpValueName As String, ByVal Reserved As Integer, ByVal dwType As Integer, ByRef lpData As Object, ByVal cbData As Integer) As Integer
+	Private Declare Function RegQueryValueEx Lib "advapi32.dll"  Alias "RegQueryValueExA"(ByVal hKey As Integer, ByVal lpValueName As String, ByVal lpReserved As Integer, ByRef lpType As Integer, ByVal lpData As String, ByRef lpcbData As Integer) As Integer
+	Private Declare Function RegQueryValueEx Lib "advapi32.dll"  Alias "RegQueryValueExA"(ByVal hKey As Integer, ByVal lpValueName As String, ByVal lpReserved As Integer, ByRef lpType As Integer, ByRef lpData As Integer, ByRef lpcbData As Integer) As Integer
+	Private Declare Function RegSetValueEx Lib "advapi32.dll"  Alias "RegSetValueExA"(ByVal hKey As Integer, ByVal lpValueName As String, ByVal Reserved As Integer, ByVal dwType As Integer, ByVal lpData As String, ByVal cbData As Integer) As Integer
+	Private Declare Function RegSetValueEx Lib "advapi32.dll"  Alias "RegSetValueExA"(ByVal hKey As Integer, ByVal lpValueName As String, ByVal Reserved As Integer, ByVal dwType As Integer, ByRef lpData As Integer, ByVal cbData As Integer) As Integer
 	Private Declare Function RegEnumKeyEx Lib "advapi32.dll"  Alias "RegEnumKeyExA"(ByVal hKey As Integer, ByVal dwIndex As Integer, ByVal lpName As String, ByRef lpcbName As Integer, ByVal lpReserved As Integer, ByVal lpClass As String, ByRef lpcbClass As Integer, ByRef lpftLastWriteTime As Object) As Integer
 	Private Declare Function RegOpenKey Lib "advapi32.dll"  Alias "RegOpenKeyA"(ByVal hKey As Integer, ByVal lpSubKey As String, ByRef phkResult As Integer) As Integer
 	
@@ -237,11 +239,11 @@ L0:
 		Dim lValueType As Integer
 		Dim strBuffer As String
 		Dim lDataBufferSize As Integer
-		Dim shortData As Short
+		Dim shortData As Integer
 		Dim lResult As Integer
 
 		RegQueryStringValue = ""
-		lResult = RegQueryValueEx(hKey, strValueName, 0, lValueType, 0, lDataBufferSize)
+		lResult = RegQueryValueEx(hKey, strValueName, 0, lValueType, vbNullString, lDataBufferSize)
 		If lResult = 0 Then
 			If lValueType = REG_SZ Then
 				strBuffer = New String(vbNullChar, lDataBufferSize)
@@ -263,11 +265,11 @@ L0:
 	Public Function RegQueryDWordValue(ByVal hKey As Integer, ByVal ValueName As String) As Integer
 		Dim lValueType As Integer
 		Dim lDataBufferSize As Integer
-		Dim shortData As Short
+		Dim shortData As Integer
 		Dim lResult As Integer
 		Dim lReturnValue As Integer
 
-		lResult = RegQueryValueEx(hKey, ValueName, 0, lValueType, 0, lDataBufferSize)
+		lResult = RegQueryValueEx(hKey, ValueName, 0, lValueType, vbNullString, lDataBufferSize)
 		If lResult = 0 Then
 			lResult = RegQueryValueEx(hKey, ValueName, 0, 0, shortData, lDataBufferSize)
 			If lResult = 0 Then lReturnValue = shortData
@@ -320,7 +322,7 @@ L0:
 		If Left(sPath, 1) = "\" Then sPath = Mid(sPath, 2)
 		
 		l_Reg_Result = RegCreateKey(hKey, sPath, h_New_Key)
-		If l_Reg_Result = 0 Then l_Reg_Result = RegSetValueEx(h_New_Key, sValue, 0, REG_DWORD, Chr(iData), 4)
+		If l_Reg_Result = 0 Then l_Reg_Result = RegSetValueEx(h_New_Key, sValue, 0, REG_DWORD, iData, 4)
 		
 		RegCloseKey(h_New_Key)
 L0: 

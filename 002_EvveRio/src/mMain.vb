@@ -62,11 +62,11 @@ Module mMain
         'Bis hierher der letzte Versuch, dass das Programm als Admin ausgeführt wird
         Try
             ' When this check returns False, the current call (assembly name plus all
-            ' arguments) is written to last_Update.bat so the same update can be started
-            ' again.
+            ' arguments, the -#e password hidden) is written to last_Update.bat so the same
+            ' update can be started again.
             If TORTERIO_UAC.ChefIfAdminIsNeeded(My.Application.Info.DirectoryPath) = False Then
                 Dim l_startFile As String = IO.Path.Combine(My.Application.Info.DirectoryPath, "last_Update.bat")
-                Dim l_aktCommand As String = My.Application.Info.AssemblyName & " " & Microsoft.VisualBasic.Command()
+                Dim l_aktCommand As String = My.Application.Info.AssemblyName & " " & mTools.HidePFXPass(Microsoft.VisualBasic.Command())
                 If IO.File.Exists(l_startFile) = True Then IO.File.Delete(l_startFile)
                 IO.File.WriteAllText(l_startFile, l_aktCommand)
             End If
@@ -186,7 +186,7 @@ Module mMain
                 If l_Path.ToLower.Contains("update.vendor.example".ToLower) = True Then
                     ' The host is switched to the external server and the scheme to https; the
                     ' original path stays in use unless that server answers.
-                    Dim l_Url_TORTERIO_Register = l_Path.Replace("update.vendor.example", "updateextern.vendor.example").Replace("http:", "https:")
+                    Dim l_Url_TORTERIO_Register = Replace(Replace(l_Path, "update.vendor.example", "updateextern.vendor.example", , , CompareMethod.Text), "http:", "https:", , , CompareMethod.Text)
                     Dim l_WebClient = TORTERIO_RegisterWeb.GetWebClient()
                     'Ob ein Connect aufgebaun werden kann überprüfen
                     Dim l_Ergebnis = Nothing
@@ -248,7 +248,7 @@ Module mMain
             l_Line = vbCrLf & vbCrLf & vbCrLf
             l_Line = l_Line + "######################################################################################################" & vbCrLf
             l_Line = l_Line + "####  " & Now().ToString("yyyyMMdd HHmmss") & vbCrLf
-            l_Line = l_Line + "#### " & Microsoft.VisualBasic.Command() & vbCrLf
+            l_Line = l_Line + "#### " & mTools.HidePFXPass(Microsoft.VisualBasic.Command()) & vbCrLf
             l_Line = l_Line + "######################################################################################################" & vbCrLf
             l_Line = l_Line + vbCrLf & vbCrLf
 
@@ -291,7 +291,7 @@ Module mMain
         Dim ExitCode As Integer = 0
         ' Only messages added after l_MessageCount count here.
         If TORTERIO.TORTERIOTools.TORTERIOMessaging.MessagesErrOccured(l_MessageCount) = True Then
-            System.Environment.ExitCode = 1
+            ExitCode = 1
 
             If l_StandAloneNoErrorReport = False Then
                 'Alle Meldungen ausgeben

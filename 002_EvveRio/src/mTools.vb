@@ -22,7 +22,7 @@ Module mTools
             adr = adr.Substring(8)
         End If
 
-        Return adr.Substring(0, adr.IndexOf("/"))
+        Return adr.Split("/"c)(0)
     End Function
 
 
@@ -64,7 +64,7 @@ Module mTools
         Dim D2 As String = Datum.Split(" ")(1)
 
         'Convert 20.03.2014 12:35:23 --> Yyyy MM DD)
-        Dim dt As New Date(D1.Split(".")(2), D1.Split(".")(1), D1.Split(".")(0), D2.Split(":")(0), D2.Split(":")(1), 0)
+        Dim dt As New Date(D1.Split(".")(2), D1.Split(".")(1), D1.Split(".")(0), D2.Split(":")(0), D2.Split(":")(1), If(D2.Split(":").Length > 2, D2.Split(":")(2), "0"))
 
         Return dt.ToString(TORTERIO_DATFormat)
     End Function
@@ -72,9 +72,9 @@ Module mTools
     Private Function TORTERIO_GerMon2ENMon(ByVal Monat As String) As String
         Dim sResult As String
         'Jänner
-        sResult = Replace(UCase(Monat), "JÄNNER", "JANUARY")
+        sResult = Replace(UCase(Monat), "JÄNNER", "JANUAR")
         'Jaenner
-        sResult = Replace(UCase(Monat), "JANUAR", "JANUARY")
+        sResult = Replace(UCase(sResult), "JANUAR", "JANUARY")
         sResult = Replace(UCase(sResult), "FEBRUAR", "FEBRUARY")
         'märz
         sResult = Replace(UCase(sResult), "MÄRZ", "MARCH")
@@ -91,8 +91,8 @@ Module mTools
         sResult = Replace(UCase(sResult), "OKTOBER", "OCTOBER")
         sResult = Replace(UCase(sResult), "NOVEMBER", "NOVEMBER")
         sResult = Replace(UCase(sResult), "DEZEMBER", "DECEMBER")
-        sResult = Replace(UCase(sResult), "01", "JANUAR")
-        sResult = Replace(UCase(sResult), "02", "FEBRUAR")
+        sResult = Replace(UCase(sResult), "01", "JANUARY")
+        sResult = Replace(UCase(sResult), "02", "FEBRUARY")
         sResult = Replace(UCase(sResult), "03", "MARCH")
         sResult = Replace(UCase(sResult), "04", "APRIL")
         sResult = Replace(UCase(sResult), "05", "MAY")
@@ -103,8 +103,8 @@ Module mTools
         sResult = Replace(UCase(sResult), "10", "OCTOBER")
         sResult = Replace(UCase(sResult), "11", "NOVEMBER")
         sResult = Replace(UCase(sResult), "12", "DECEMBER")
-        sResult = Replace(UCase(sResult), "1", "JANUAR")
-        sResult = Replace(UCase(sResult), "2", "FEBRUAR")
+        sResult = Replace(UCase(sResult), "1", "JANUARY")
+        sResult = Replace(UCase(sResult), "2", "FEBRUARY")
         sResult = Replace(UCase(sResult), "3", "MARCH")
         sResult = Replace(UCase(sResult), "4", "APRIL")
         sResult = Replace(UCase(sResult), "5", "MAY")
@@ -119,13 +119,13 @@ Module mTools
     Public Function RepWebAdr(ByVal adr As String) As String
         If m_IsExternServer = False Then
             If Not adr.ToUpper.StartsWith("HTTP://") Then
-                Return "Http://" & adr
+                Return "Http://" & If(adr.ToUpper.StartsWith("HTTPS://"), adr.Substring(8), adr)
             Else
                 Return adr
             End If
         Else
             If Not adr.ToUpper.StartsWith("HTTPS://") Then
-                Return "Https://" & adr
+                Return "Https://" & If(adr.ToUpper.StartsWith("HTTP://"), adr.Substring(7), adr)
             Else
                 Return adr
             End If
@@ -163,10 +163,9 @@ Module mTools
                     End Try
                     While (Not objActiveX Is Nothing And (thrAll))
                         objActiveX = Nothing
-                        ' A cancel is logged, but iRet stays True, so the function still returns
-                        ' True.
+                        ' A cancel is logged and the function returns False.
                         If MsgBox("Bitte beenden Sie " & P & vbCrLf & "und bestaetigen Sie danach mit OK", vbOKCancel, My.Application.Info.ProductName & " - Warning") = vbCancel Then
-                            thrAll = False
+                            thrAll = False : iRet = False
                             EvveRio.TORTERIO.TORTERIOTools.TORTERIOMessaging.MessageAdd("Update wurde vom Benutzer abgebrochen(Beenden von ActiveXApps)", "mMain-->Main", Nothing, TORTERIO.TORTERIOTools.TORTERIOMessaging.MsgTypes.IsError_NonCritical, False, Nothing)
                         End If
                         Try
@@ -218,13 +217,22 @@ Module mTools
 
             End If
 
-            objWait.Close()
         Catch ex As Exception
             EvveRio.TORTERIO.TORTERIOTools.TORTERIOMessaging.MessageAdd("Fehler beim warten aufs beenden von Prozessen(" & ProcMustNorRun & ")", "mTools-->WaitForProcesses2End", ex, TORTERIO.TORTERIOTools.TORTERIOMessaging.MsgTypes.IsError_Critical, False, Nothing)
             iRet = False
+        Finally
+            objWait.Close()
         End Try
 
         Return iRet
+    End Function
+
+    ''' <summary>The command line with the value of "-#e" (code-signing password) replaced by "****".</summary>
+    Public Function HidePFXPass(ByVal cmd As String) As String
+        For Each l_arg As String In SplitCommandLineArgs(cmd)
+            If l_arg IsNot Nothing AndAlso LCase(Left(l_arg, 3)) = "-#e" AndAlso Len(l_arg) > 3 Then cmd = Text.RegularExpressions.Regex.Replace(cmd, "(-#e[""']?)" & Text.RegularExpressions.Regex.Escape(Mid(l_arg, 4)), "$1****", Text.RegularExpressions.RegexOptions.IgnoreCase)
+        Next
+        Return cmd
     End Function
 
     Public Function SplitCommandLineArgs(ByVal args As String) As String()
@@ -237,7 +245,7 @@ Module mTools
             Dim comLineArgs(0) As String, argLen As Integer, pos As Integer, startpos As Integer
             argLen = 1
             If InStr(args, """") Then
-                While argLen < Len(args)
+                While argLen <= Len(args)
                     'Finde das erste Leerzeichen oder Anführungszeichen
                     'Setze die position auf die Länge = Ende
                     pos = InStr(argLen, args, " ")
