@@ -186,7 +186,7 @@ Module mMain
                 If l_Path.ToLower.Contains("update.vendor.example".ToLower) = True Then
                     ' The host is switched to the external server and the scheme to https; the
                     ' original path stays in use unless that server answers.
-                    Dim l_Url_TORTERIO_Register = Replace(Replace(l_Path, "update.vendor.example", "updateextern.vendor.example", , , CompareMethod.Text), "http:", "https:", , , CompareMethod.Text)
+                    Dim l_Url_TORTERIO_Register = l_Path.Replace("update.vendor.example", "updateextern.vendor.example").Replace("http:", "https:")
                     Dim l_WebClient = TORTERIO_RegisterWeb.GetWebClient()
                     'Ob ein Connect aufgebaun werden kann überprüfen
                     Dim l_Ergebnis = Nothing

@@ -119,13 +119,13 @@ Module mTools
     Public Function RepWebAdr(ByVal adr As String) As String
         If m_IsExternServer = False Then
             If Not adr.ToUpper.StartsWith("HTTP://") Then
-                Return "Http://" & If(adr.ToUpper.StartsWith("HTTPS://"), adr.Substring(8), adr)
+                Return "Http://" & adr
             Else
                 Return adr
             End If
         Else
             If Not adr.ToUpper.StartsWith("HTTPS://") Then
-                Return "Https://" & If(adr.ToUpper.StartsWith("HTTP://"), adr.Substring(7), adr)
+                Return "Https://" & adr
             Else
                 Return adr
             End If
