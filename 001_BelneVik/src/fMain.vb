@@ -4,7 +4,7 @@ Imports Microsoft.Win32
 Public Class fMain
 
 
-    Private Sub Form1_Load(sender As Object, e As System.EventArgs) Handles Me.Load
+    Private Sub fMain_Load(sender As Object, e As System.EventArgs) Handles Me.Load
         cmdUpdateApps_Click(Nothing, Nothing)
     End Sub
 
@@ -36,7 +36,6 @@ Public Class fMain
                 For Each row As DataGridViewRow In dgApps.Rows
 
                     If row.Cells("colupdate").Value Then
-                        Dim updatePath As String = ""
                         Dim AppInfo As WebRegister.ApplicationInfo = row.DataBoundItem
                         UpdateApplication(txt_ProgramPath.Text, AppInfo)
                     End If
@@ -117,8 +116,8 @@ Public Class fMain
             Dim SupportDeclarationStr As String = AcadApp.Preferences.Files.SupportPath
             Dim sarr() As String = SupportDeclarationStr.Split(";")
             Dim contained As Boolean = False
-            For Each suppport As String In sarr
-                If suppport.ToLower = TORTERIOPath.ToLower Then
+            For Each support As String In sarr
+                If support.ToLower = TORTERIOPath.ToLower Then
                     contained = True
                     Exit For
                 End If
@@ -148,10 +147,8 @@ Public Class fMain
     Private Sub LoadApp_Acad(acadapp As Object, App As WebRegister.ApplicationInfo, TORTERIOPath As String)
         Try
 
-            Dim IntelliCADversion As Object
             InsertSupportpath(TORTERIOPath, acadapp)
-            IntelliCADversion = acadapp.Version.Split(" ")(0).Replace("s", "")
-            Dim varstring As String = IntelliCADversion
+            Dim varstring As String = acadapp.Version.Split(" ")(0).Replace("s", "")
             Dim varsarr() As String = varstring.Split(".")
             Dim vara As Integer = varsarr(0)
             Dim varb As Integer = varsarr(1)
@@ -185,10 +182,8 @@ Public Class fMain
     Private Sub LoadApp_Brics(acadapp As Object, App As WebRegister.ApplicationInfo, TORTERIOPath As String)
         Try
 
-            Dim IntelliCADversion As Object
             InsertSupportpath(TORTERIOPath, acadapp)
-            IntelliCADversion = acadapp.Version.Split(" ")(0).Replace("s", "")
-            Dim varstring As String = IntelliCADversion
+            Dim varstring As String = acadapp.Version.Split(" ")(0).Replace("s", "")
             Dim varsarr() As String = varstring.Split(".")
             Dim vara As Integer = varsarr(0)
             Dim varb As Integer = varsarr(1)
@@ -259,7 +254,7 @@ Public Class fMain
         Return UpdateCFG
     End Function
 
-    Private Sub cmdUpdateAll_Click_1(sender As System.Object, e As System.EventArgs) Handles cmdUpdateAll.Click
+    Private Sub cmdUpdateAll_Click(sender As System.Object, e As System.EventArgs) Handles cmdUpdateAll.Click
         If dgApps.Rows IsNot Nothing AndAlso dgApps.Rows.Count > 0 Then
             For Each row As Windows.Forms.DataGridViewRow In dgApps.Rows
                 row.Cells.Item("colupdate").Value = True
@@ -363,7 +358,6 @@ Public Class fMain
             Dim moHDCollection As ManagementObjectCollection
             moHDSearch = New ManagementObjectSearcher("Select * From Win32_OperatingSystem")
             moHDCollection = moHDSearch.Get()
-            Dim strHDSerNo As String = String.Empty
             For Each moItem In moHDCollection
                 strWinID = moItem("Serialnumber")
                 Exit For
@@ -391,7 +385,7 @@ Public Class fMain
     End Function
 
 
-    Private Sub Button3_Click(sender As System.Object, e As System.EventArgs) Handles cmdOpenMail.Click
+    Private Sub cmdOpenMail_Click(sender As System.Object, e As System.EventArgs) Handles cmdOpenMail.Click
         Process.Start("mailto:hotline@support.example")
     End Sub
 
