@@ -10,7 +10,7 @@ Module mMain
         ' the end only sees messages added during this run.
         Dim l_MessageCount As Integer = TORTERIO.TORTERIOTools.TORTERIOMessaging.MessagesLastID(TORTERIO.TORTERIOTools.TORTERIOMessaging.MsgTypes.IsError_Critical)
 
-        Dim l_User As String = ""
+        Dim l_LocalFolder As String = ""
         Dim l_ID As String = ""
         Dim l_StandAlone As String = "0"
         Dim l_Typ As String = "0"
@@ -45,7 +45,7 @@ Module mMain
         Dim l_OptionJ As Boolean
         Dim l_ShellWait_GUI As Boolean
         Dim l_DeleteMsi As Boolean
-        Dim l_DeleteMsi_Pflade As String
+        Dim l_DeleteMsi_Pfade As String
         Dim l_ShellPath As Boolean
         Dim l_ShowAllMsg As Boolean
         Dim l_StandAloneApp As String
@@ -84,7 +84,7 @@ Module mMain
 
                 ' Switches match by case-insensitive prefix, and the value is everything after
                 ' it, e.g. "-sC:\Temp" gives "C:\Temp".
-                If LCase(Left(l_arg, 2)) = "-s" Then l_User = Mid(l_arg, 3)
+                If LCase(Left(l_arg, 2)) = "-s" Then l_LocalFolder = Mid(l_arg, 3)
                 If LCase(Left(l_arg, 2)) = "-t" Then l_Path = Mid(l_arg, 3)
                 If LCase(Left(l_arg, 2)) = "-m" Then l_Silent = True
 
@@ -127,7 +127,7 @@ Module mMain
 
                 If LCase(Left(l_arg, 2)) = "-d" Then
                     l_DeleteMsi = True
-                    l_DeleteMsi_Pflade = Mid(l_arg, 3)
+                    l_DeleteMsi_Pfade = Mid(l_arg, 3)
                 End If
 
                 ' "-p" is also read at the ActiveX name line above, so one switch sets both
@@ -214,9 +214,9 @@ Module mMain
         ' update nor the code check runs, but logging and the program start still happen.
         Dim l_runUpdate As Boolean = True
         Try
-            If l_User <> String.Empty Then
+            If l_LocalFolder <> String.Empty Then
                 ' Failure to create the user directory is ignored.
-                If IO.Directory.Exists(l_User) = False Then IO.Directory.CreateDirectory(l_User)
+                If IO.Directory.Exists(l_LocalFolder) = False Then IO.Directory.CreateDirectory(l_LocalFolder)
             End If
         Catch ex As Exception
         End Try
@@ -228,7 +228,7 @@ Module mMain
             ' The update takes precedence; "-#c" and "-#f" both clear l_DoUpdate, but only
             ' "-#c" reaches the code check.
             If l_DoUpdate = True Then
-                DoUpdate(l_User, l_Path, l_ShellMsi, l_ExitFromUpdate, l_ActiveXWait, l_DownloadUseExtern, l_Force, l_DoBefore, l_ShellWait, l_ShellWait_GUI, l_ExitCodeCheck, l_StandAloneTestMode, _
+                DoUpdate(l_LocalFolder, l_Path, l_ShellMsi, l_ExitFromUpdate, l_ActiveXWait, l_DownloadUseExtern, l_Force, l_DoBefore, l_ShellWait, l_ShellWait_GUI, l_ExitCodeCheck, l_StandAloneTestMode, _
                          l_DelMsgIDs, l_ForceStandardUpdate, l_StandAloneNoErrorReport)
             ElseIf l_StandAloneCodeSign = True Then
                 TORTERIO_RegisterWeb.DoCodeCheck(l_StandAlone, l_ID, l_Typ)
@@ -271,7 +271,6 @@ Module mMain
         If IO.File.Exists(l_ShellFile) Then l_ShellCMD = l_ShellFile
         If l_ShellFile <> String.Empty AndAlso IO.File.Exists(l_ShellFile) = False Then
             Dim l_tmpExtIndex As Integer = l_ShellFile.ToLower.IndexOf(".exe")
-            If l_tmpExtIndex <= 0 Then l_tmpExtIndex = l_ShellFile.ToLower.IndexOf(".exe")
             ' An index of 0 means the text starts with ".exe" and has no file name, so it is
             ' rejected like a missing ".exe".
             If l_tmpExtIndex > 0 Then

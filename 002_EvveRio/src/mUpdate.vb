@@ -6,10 +6,10 @@ Module mUpdate
     Public m_IsExternServer As Boolean = False
 
     ''' <summary>
-    ''' Update aus den Schaltern von mMain: User ist der lokale Ordner (-s), Path die URL des
+    ''' Update aus den Schaltern von mMain: LocalFolder ist der lokale Ordner (-s), Path die URL des
     ''' Serverordners (-t).
     ''' </summary>
-    Public Function DoUpdate(ByVal User As String, ByVal Path As String, ByVal ShellMsi As Boolean, ByVal ExitFromUpdate As Boolean, ByVal ActiveXWait As Boolean, ByVal DownloadUseExtern As Boolean, ByVal Force As Boolean, ByVal DoBefore As String, ByVal ShellWait As Boolean, ByVal ShellWait_GUI As Boolean, ByVal ExitCodeCheck As Boolean, ByVal StandAloneTestMode As Boolean, _
+    Public Function DoUpdate(ByVal LocalFolder As String, ByVal Path As String, ByVal ShellMsi As Boolean, ByVal ExitFromUpdate As Boolean, ByVal ActiveXWait As Boolean, ByVal DownloadUseExtern As Boolean, ByVal Force As Boolean, ByVal DoBefore As String, ByVal ShellWait As Boolean, ByVal ShellWait_GUI As Boolean, ByVal ExitCodeCheck As Boolean, ByVal StandAloneTestMode As Boolean, _
                              ByVal DelMsgIDs As String, ByVal ForceStandardUpdate As String, ByVal StandAloneNoErrorReport As Boolean) As Boolean
         If DoBefore <> String.Empty Then
             Try
@@ -41,7 +41,7 @@ Module mUpdate
         l_Cfg.doExchange = Not StandAloneTestMode
         l_Cfg.Silent = StandAloneNoErrorReport
         l_Cfg.ShowForm = Not StandAloneNoErrorReport
-        Return TORTERIO.RegUpdate.Update.Update.DoUpdate(User, l_Cfg)
+        Return TORTERIO.RegUpdate.Update.Update.DoUpdate(LocalFolder, l_Cfg)
     End Function
 
 End Module
