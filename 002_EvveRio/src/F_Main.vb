@@ -67,7 +67,7 @@ Partial Friend Class F_Main
 		' Curcnt must lie between 0 and the file count passed to ShowDownloadInfo, which set
 		' Maximum; a value outside that range makes the progress bar throw. GesCnt only feeds the
 		' text.
-		prgBar_All.Value = CInt(Curcnt)
+		prgBar_All.Value = Curcnt
 	End Sub
 
 	Private Sub cmd_doDownload_Click(sender As Object, e As EventArgs) Handles cmd_doDownload.Click

@@ -64,7 +64,7 @@ Module mMain
             ' When this check returns False, the current call (assembly name plus all
             ' arguments, the -#e password hidden) is written to last_Update.bat so the same
             ' update can be started again.
-            If TORTERIO_UAC.ChefIfAdminIsNeeded(My.Application.Info.DirectoryPath) = False Then
+            If TORTERIO_UAC.CheckIfAdminIsNeeded(My.Application.Info.DirectoryPath) = False Then
                 Dim l_startFile As String = IO.Path.Combine(My.Application.Info.DirectoryPath, "last_Update.bat")
                 Dim l_aktCommand As String = My.Application.Info.AssemblyName & " " & mTools.HidePFXPass(Microsoft.VisualBasic.Command())
                 If IO.File.Exists(l_startFile) = True Then IO.File.Delete(l_startFile)

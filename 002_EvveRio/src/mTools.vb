@@ -33,7 +33,7 @@ Module mTools
     Public Function byteToString(ByVal Bytes As Long) As String
         Dim sResult As String = ""
         Dim dbl As Double
-        Dim TB As Double
+        Dim MB As Double
         Dim GB As Double
 
         If Bytes < 1024 Then
@@ -42,8 +42,8 @@ Module mTools
             dbl = Bytes / 1024
             sResult = Trim(Format(dbl, "0.0")) + " kB"
         ElseIf Bytes >= 1048576 And Bytes < 1073741824 Then
-            TB = Bytes / 1024 / 1024
-            sResult = Trim(Format(TB, "0.0")) + " MB"
+            MB = Bytes / 1024 / 1024
+            sResult = Trim(Format(MB, "0.0")) + " MB"
         ElseIf Bytes >= 1073741824 Then
             GB = Bytes / 1024 / 1024 / 1024
             sResult = Trim(Format(GB, "0.0")) + " GB"
@@ -185,17 +185,17 @@ Module mTools
         Return iRet
     End Function
 
-    Public Function WaitForProcesses2End(ByVal ProcMustNorRun As String) As Boolean
+    Public Function WaitForProcesses2End(ByVal ProcMustNotRun As String) As Boolean
         Dim iRet As Boolean = True
 
         Dim objWait As New F_Wait
         ' The whole semicolon list is put into the text, not a single name.
-        objWait.lbl_WaitDesc.Text = objWait.lbl_WaitDesc.Text.Replace("%PROCESSNAME%", ProcMustNorRun)
+        objWait.lbl_WaitDesc.Text = objWait.lbl_WaitDesc.Text.Replace("%PROCESSNAME%", ProcMustNotRun)
 
         Try
-            If Len(Trim(ProcMustNorRun)) > 0 Then
+            If Len(Trim(ProcMustNotRun)) > 0 Then
                 Dim Procs() As String
-                Procs = Split(ProcMustNorRun, ";")
+                Procs = Split(ProcMustNotRun, ";")
                 Dim thrAll As Boolean = True
                 objWait.Show()
                 objWait.prgBar_All.Style = ProgressBarStyle.Blocks
@@ -218,7 +218,7 @@ Module mTools
             End If
 
         Catch ex As Exception
-            EvveRio.TORTERIO.TORTERIOTools.TORTERIOMessaging.MessageAdd("Fehler beim warten aufs beenden von Prozessen(" & ProcMustNorRun & ")", "mTools-->WaitForProcesses2End", ex, TORTERIO.TORTERIOTools.TORTERIOMessaging.MsgTypes.IsError_Critical, False, Nothing)
+            EvveRio.TORTERIO.TORTERIOTools.TORTERIOMessaging.MessageAdd("Fehler beim warten aufs beenden von Prozessen(" & ProcMustNotRun & ")", "mTools-->WaitForProcesses2End", ex, TORTERIO.TORTERIOTools.TORTERIOMessaging.MsgTypes.IsError_Critical, False, Nothing)
             iRet = False
         Finally
             objWait.Close()

@@ -29,7 +29,7 @@ Module TORTERIO_UAC
         Return principal.IsInRole(WindowsBuiltInRole.Administrator)
     End Function
 
-    Public Function ChefIfAdminIsNeeded(ByVal localpath As String) As Boolean
+    Public Function CheckIfAdminIsNeeded(ByVal localpath As String) As Boolean
         Try
             Dim tmpFile = Path.Combine(localpath, Path.GetRandomFileName)
             File.WriteAllText(tmpFile, "test")
